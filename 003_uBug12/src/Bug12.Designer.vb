@@ -130,7 +130,7 @@ Partial Public Class Bug12
         '
         'MenuItem4
         '
-        Me.MenuItem4.Enabled = False
+        Me.MenuItem4.Enabled = True
         Me.MenuItem4.Index = 0
         Me.MenuItem4.Text = "Save Transcipt"
         '

@@ -140,6 +140,12 @@ Partial Public Class Bug12
 
     End Sub
 
+    Private Sub MenuItem4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem4.Click
+        Dim Dialog As New SaveFileDialog
+        Dialog.Filter = "Text files (*.txt)|*.txt|All files (*.*)|*.*"
+        If Dialog.ShowDialog(Me) = DialogResult.OK Then txtDisplay.SaveFile(Dialog.FileName, RichTextBoxStreamType.PlainText)
+    End Sub
+
     Private Sub mnuCmdLst_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCmdLst.Click
         Me.txtDisplay.AppendText(Par.Help())
     End Sub

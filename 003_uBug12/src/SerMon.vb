@@ -281,7 +281,7 @@ Public Class SerMon
             ' For example &H1234 gives &H12 here and &H34 below. Values below 0 or above &HFFFF
             ' make CByte throw OverflowException before anything is sent.
             outputstream(3) = CByte(data \ Dx128Rev10)
-            outputstream(4) = CByte(data - data \ Dx128Rev10 * Dx128Rev10)
+            outputstream(4) = CByte(data - (data \ Dx128Rev10) * Dx128Rev10)
             Me.serial.ClearInputBuffer()
             Me.serial.Write(outputstream)
             Me.serial.Read(3)

@@ -79,6 +79,8 @@ Module Board
         Dim RegisterCommand As Boolean = (Command >= &HA9 AndAlso Command <= &HAF) OrElse Command = &HB2
         If RegisterCommand AndAlso Status = UPR Then
             Skip(Command)
+            ' A refused register read keeps its reply's length, so the error byte stands where it is read.
+            If Command = &HA9 Then Send(New Byte(10) {})
             Reply(CNAR)
             Return
         End If
