@@ -61,7 +61,7 @@ Public Class Rs232
 
     Public Function IsPortAvailable(ByVal Port As Integer) As Boolean
         Dim Name As String = PortFile(Port)
-        Return Name <> "" AndAlso File.Exists(Name)
+        Return Name <> "" AndAlso IO.File.Exists(Name)
     End Function
 
     Public ReadOnly Property IsOpen() As Boolean

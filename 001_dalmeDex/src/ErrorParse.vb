@@ -19,7 +19,7 @@ Public Class ErrorParse
         Dim X As Integer
         Try
             'Read Compilation Errors
-            xFileReader = File.OpenText(ErrorFile)
+            xFileReader = IO.File.OpenText(ErrorFile)
             While xFileReader.Peek <> -1
                 xFileReader.ReadLine()
                 X = X + 1
@@ -29,7 +29,7 @@ Public Class ErrorParse
             ' Nothing, which Left treats as an empty string.
             ReDim LineErrors(X)
             I = 0
-            xFileReader = File.OpenText(ErrorFile)
+            xFileReader = IO.File.OpenText(ErrorFile)
             While xFileReader.Peek <> -1
                 LineErrors(I) = xFileReader.ReadLine()
                 I = I + 1

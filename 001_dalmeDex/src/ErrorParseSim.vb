@@ -12,7 +12,7 @@ Public Class ErrorParseSim
         Dim I As Integer
         Dim X As Integer
         Try
-        xFileReader = File.OpenText(ErrorFile)
+        xFileReader = IO.File.OpenText(ErrorFile)
         While xFileReader.Peek <> -1
             xFileReader.ReadLine()
             X = X + 1
@@ -22,7 +22,7 @@ Public Class ErrorParseSim
         ' turns into an empty string, so Parse skips it.
         ReDim LineErrors(X)
         I = 0
-        xFileReader = File.OpenText(ErrorFile)
+        xFileReader = IO.File.OpenText(ErrorFile)
         While xFileReader.Peek <> -1
             LineErrors(I) = xFileReader.ReadLine()
             I = I + 1

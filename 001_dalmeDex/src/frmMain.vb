@@ -163,7 +163,7 @@ Partial Public Class frmMain
     ''' This stays Nothing until an array is assigned, so code that reads it has to allow for
     ''' Nothing.
     ''' </summary>
-    Private ErrorLineData() As ErrorLine
+    Private ErrorLineData() As ErrorParse.ErrorLine
 
 #Region " Windows Form Designer generated code "
 
