@@ -12,6 +12,10 @@ Public Module Ui
         Target.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, New Object() {Args})
     End Sub
 
+    Public Function AllControls(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
     Public Sub Press(ByVal Target As Control, ByVal Key As Char)
         Raise(Target, "OnKeyPress", New KeyPressEventArgs(Key))
     End Sub
@@ -34,6 +38,32 @@ Public Module Ui
             Threading.Thread.Sleep(20)
         End While
     End Sub
+
+    ''' <summary>
+    ''' Runs Act on the first open form that passes Match, from a timer on this thread, so it
+    ''' also reaches modal dialogs shown after this call.
+    ''' </summary>
+    Public Sub WhenShown(ByVal Match As Func(Of Form, Boolean), ByVal Act As Action(Of Form))
+        Dim Poll As New Timer With {.Interval = 100}
+        AddHandler Poll.Tick, Sub()
+                                  Dim Found As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso Match(f))
+                                  If Found Is Nothing Then Return
+                                  Poll.Stop()
+                                  Act(Found)
+                              End Sub
+        Poll.Start()
+    End Sub
+
+    ''' <summary>The text of the next message box, which is then closed with its first button.</summary>
+    Public Function NextMessage(Optional ByVal Answer As String = Nothing) As Func(Of String)
+        Dim Text As String = Nothing
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
+                  Sub(f)
+                      Text = CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+                      f.Controls.OfType(Of Button)().First(Function(b) Answer Is Nothing OrElse b.Text = Answer).PerformClick()
+                  End Sub)
+        Return Function() Text
+    End Function
 
     ''' <summary>Answers the next file dialog titled Title with Name, from another thread.</summary>
     Public Sub Answer(ByVal Title As String, ByVal Name As String)

@@ -197,6 +197,10 @@ Partial Public Class frmMain
         ExecuteAppAction(AppAction.UnComment)
     End Sub
 
+    Private Sub mnuEditDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditDelete.Click
+        ExecuteAppAction(AppAction.Delete)
+    End Sub
+
     Private Sub mnuEditSelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditSelectAll.Click
         ExecuteAppAction(AppAction.SelectAll)
     End Sub

@@ -155,7 +155,7 @@ Namespace ActiproSoftware.SyntaxEditor
         End Property
         Public ReadOnly Property EndOffset() As Integer
             Get
-                Return Editor.SelectionStart + Editor.SelectionLength
+                Return Math.Min(Editor.SelectionStart + Editor.SelectionLength, Editor.TextLength)
             End Get
         End Property
         Public ReadOnly Property EndPosition() As Position
@@ -165,7 +165,7 @@ Namespace ActiproSoftware.SyntaxEditor
         End Property
         Public ReadOnly Property Length() As Integer
             Get
-                Return Editor.SelectionLength
+                Return EndOffset - Editor.SelectionStart
             End Get
         End Property
         Public Sub SelectAll()
@@ -314,6 +314,7 @@ Namespace ActiproSoftware.SyntaxEditor
 
         Friend Function PositionOf(ByVal Offset As Integer) As Position
             Dim All As LineCollection = Lines
+            Offset = Math.Max(0, Math.Min(Offset, Editor.TextLength))
             Dim Index As Integer = All.IndexOf(Offset)
             Return New Position(Index, Offset - All(Index).StartOffset)
         End Function
