@@ -32,7 +32,7 @@ Partial Public Class frmMain
         NewProjectDialog.InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\My nqBasic Projects"
 
         If NewProjectDialog.ShowDialog = DialogResult.OK Then
-            Dim sName As String = NewProjectDialog.FileName
+            Dim sName As String = NewProjectDialog.FileName.Replace("/", "\")
             Dim o As New frmNewProject(Me, sName)
             ' Show returns at once, so ProjectNotBlank becomes True when the new-project form
             ' opens, not when it completes.
@@ -595,7 +595,7 @@ Partial Public Class frmMain
         End If
         OpenFileDialog.InitialDirectory = CurrentProject.Path
         If OpenFileDialog.ShowDialog = DialogResult.OK Then
-            Dim sName As String = OpenFileDialog.FileName
+            Dim sName As String = OpenFileDialog.FileName.Replace("/", "\")
             ' Splits the path after its last backslash and keeps the backslash on the folder.
             ' Example: "C:\proj\main.nqb" gives psPath "C:\proj\" (8 chars) and sName "main.nqb".
             Dim psPath As String = Mid(sName, 1, InStrRev(sName, "\"))
@@ -630,7 +630,7 @@ Partial Public Class frmMain
         ' opened.
         OpenFileDialog.InitialDirectory = CurrentProject.Path
         If OpenFileDialog.ShowDialog = DialogResult.OK Then
-            Dim sName As String = OpenFileDialog.FileName
+            Dim sName As String = OpenFileDialog.FileName.Replace("/", "\")
             Dim psPath As String = Mid(sName, 1, InStrRev(sName, "\"))
             ' Same split as in OpenFile: psPath keeps its trailing backslash, and sName is the
             ' rest.
@@ -777,7 +777,7 @@ Partial Public Class frmMain
                 NewFileDialog.InitialDirectory = CurrentProject.Path
 
                 If NewFileDialog.ShowDialog = DialogResult.OK Then
-                    Dim sName As String = NewFileDialog.FileName
+                    Dim sName As String = NewFileDialog.FileName.Replace("/", "\")
                     Dim psPath As String = Mid(sName, 1, InStrRev(sName, "\"))
                     sName = Mid(sName, Len(psPath) + 1)
                     ' The new file has to sit in the project folder, compared as exact strings

@@ -181,8 +181,8 @@ Partial Public Class frmMain
                     ' CloseAllInProject walks the current project's file list to find them.
                     CloseAllInProject()
                     CurrentProject = New Project
-                    CurrentProject.OpenProject(OpenProjectDialog.FileName)
-                    AddToRecentProjects(OpenProjectDialog.FileName)
+                    CurrentProject.OpenProject(OpenProjectDialog.FileName.Replace("/", "\"))
+                    AddToRecentProjects(OpenProjectDialog.FileName.Replace("/", "\"))
                     ProjectNotBlank = True
                     DisplayProjectTree()
                     OpenAllInProject()
@@ -453,7 +453,7 @@ Partial Public Class frmMain
                 ' error's file name is looked up in the project list to get that handle.
                 If ED.xFile.FileWindowHandle.Equals(CurrentProject.FilesList.Filenamed(ErrorLine.Filename).FileWindowHandle) Then
                     Try
-                        If ED.seMain.Document.Lines.Count > ErrorLine.Line Then ED.seMain.Document.Indicators.Add(New ActiproSoftware.SyntaxEditor.CompilerErrorIndicator, ED.seMain.Document.Lines(ErrorLine.Line - 1).StartOffset, ED.seMain.Document.Lines(ErrorLine.Line - 1).EndOffset - ED.seMain.Document.Lines(ErrorLine.Line - 1).StartOffset)
+                        If ED.seMain.Document.Lines.Count >= ErrorLine.Line Then ED.seMain.Document.Indicators.Add(New ActiproSoftware.SyntaxEditor.CompilerErrorIndicator, ED.seMain.Document.Lines(ErrorLine.Line - 1).StartOffset, ED.seMain.Document.Lines(ErrorLine.Line - 1).EndOffset - ED.seMain.Document.Lines(ErrorLine.Line - 1).StartOffset)
                     Catch er As System.ArgumentOutOfRangeException
                         AppendLog(er.Message & vbCrLf)
                     End Try
