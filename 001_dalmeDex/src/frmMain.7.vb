@@ -279,7 +279,7 @@ Partial Public Class frmMain
 
         ' The loader is started without waiting for it. The COM port number comes from the
         ' registry setting loader/comport and defaults to 1, giving an argument like -c1.
-        Shell(System.AppDomain.CurrentDomain.BaseDirectory & "\bin\quickload.exe -c" & GetSetting("nqbasic", "loader", "comport", "1") & " " & """" & binFileName & """", AppWinStyle.NormalFocus)
+        Shell((System.AppDomain.CurrentDomain.BaseDirectory & "\bin\quickload.exe -c" & GetSetting("nqbasic", "loader", "comport", "1") & " " & """" & binFileName & """").Replace("\"c, IO.Path.DirectorySeparatorChar), AppWinStyle.NormalFocus)
     End Sub
 
     Private Function BuildNow() As Boolean
@@ -292,7 +292,7 @@ Partial Public Class frmMain
         ' Shell waits for the compiler to exit because the .err file it writes is read on the very
         ' next line; the UI stays blocked until then. The project path is quoted so folders with
         ' spaces reach the compiler as one argument.
-        Shell(System.AppDomain.CurrentDomain.BaseDirectory & "\bin\nqbasic12.exe " & """" & CurrentProject.Path & CurrentProject.FileName & """", AppWinStyle.Hide, True)
+        Shell((System.AppDomain.CurrentDomain.BaseDirectory & "\bin\nqbasic12.exe " & """" & CurrentProject.Path & CurrentProject.FileName & """").Replace("\"c, IO.Path.DirectorySeparatorChar), AppWinStyle.Hide, True)
         Dim oErrorParse As New ErrorParse(CurrentProject.Path & CurrentProject.FileName.Substring(0, Len(CurrentProject.FileName) - 4) & ".err")
         Dim numErrors As Integer = oErrorParse.GetErrorCount()
         oErrorParse.ParseErrorFile()
@@ -316,7 +316,7 @@ Partial Public Class frmMain
             ' The simulator pass runs only when the compiler reported no errors, and its results
             ' are read from the same .err file name.
             AppendLog("Calling:" & System.AppDomain.CurrentDomain.BaseDirectory & "\bin\68hc12.exe " & """" & CurrentProject.Path & CurrentProject.FileName.Substring(0, Len(CurrentProject.FileName) - 4) & ".sim" & """" & vbCrLf)
-            Shell(System.AppDomain.CurrentDomain.BaseDirectory & "\bin\68hc12.exe " & """" & CurrentProject.Path & CurrentProject.FileName.Substring(0, Len(CurrentProject.FileName) - 4) & ".sim" & """", AppWinStyle.Hide, True)
+            Shell((System.AppDomain.CurrentDomain.BaseDirectory & "\bin\68hc12.exe " & """" & CurrentProject.Path & CurrentProject.FileName.Substring(0, Len(CurrentProject.FileName) - 4) & ".sim" & """").Replace("\"c, IO.Path.DirectorySeparatorChar), AppWinStyle.Hide, True)
             Dim oErrorParseSim As New ErrorParseSim(CurrentProject.Path & CurrentProject.FileName.Substring(0, Len(CurrentProject.FileName) - 4) & ".err")
             If Not oErrorParseSim.LineError Is Nothing Then
                 Dim str As String
@@ -658,7 +658,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub mnuuBug12_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuuBug12.Click
-        Process.Start(AppDomain.CurrentDomain.BaseDirectory & "\bin\ubug12.exe")
+        Process.Start((AppDomain.CurrentDomain.BaseDirectory & "\bin\ubug12.exe").Replace("\"c, IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub mnuAbout_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuAbout.Click

@@ -69,7 +69,7 @@ Public Class frmRegister
         Try
             ' Wait=True blocks until the helper exits, so the key file read below has been written
             ' before it is opened.
-            Shell(AppDomain.CurrentDomain.BaseDirectory & "\bin\68hc12.exe uniquecomputerkey", AppWinStyle.Hide, True)
+            Shell((AppDomain.CurrentDomain.BaseDirectory & "\bin\68hc12.exe uniquecomputerkey").Replace("\"c, IO.Path.DirectorySeparatorChar), AppWinStyle.Hide, True)
 
             With New IO.StreamReader(AppDomain.CurrentDomain.BaseDirectory & "\bin\nqbasic12.dat")
                 txtPcKey.Text = .ReadLine

@@ -10,8 +10,9 @@ Module Compiler
         Dim Errors As New List(Of String)
         Dim Statements As New List(Of String)
         For Each Source As String In SourceFiles(Project)
-            Dim Name As String = Folder & Source
-            Dim Found As String = Name
+            ' Errors name the file as the IDE does, with backslashes.
+            Dim Name As String = (Folder & Source).Replace("/"c, "\"c)
+            Dim Found As String = Folder & Source
             If Not File.Exists(Found) Then Found = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "include", Source)
             If Not File.Exists(Found) Then
                 Errors.Add("ERROR """ & Name & """ line 1: source file not found")
