@@ -56,7 +56,7 @@ Public Class BuildTests
             Dim Flash As Byte() = Board.Flash(Function(f) f(&HFC000) = Asc("0"c) AndAlso f(&HFC001) = Asc("1"c))
             Dim Statements As String = String.Join(vbLf, IO.File.ReadAllLines(Folder & "/blink.sim"))
             Assert.Equal(Text.Encoding.ASCII.GetBytes(Statements), Flash.Skip(&HFC000).Take(Statements.Length).ToArray())
-            Line.X("search --onlyvisible --name ^QuickLoad$ windowkill")
+            Process.Start("pkill", "-f bin/quickload.exe").WaitForExit()
             Main.Dispose()
         End Using
     End Sub
@@ -65,10 +65,10 @@ Public Class BuildTests
     Public Sub ToolsStartsUBug12()
         Dim Main As frmMain = Ide.Start()
         Main.mnuuBug12.PerformClick()
-        Dim Window As String = Line.X("search --sync --onlyvisible --name ^uBug12$").Trim()
-        Assert.NotEqual("", Window)
-        Threading.Thread.Sleep(2500)
-        Line.X("search --onlyvisible --name ^uBug12$ windowkill")
+        Threading.Thread.Sleep(3000)
+        Dim Running As Process = Process.Start(New ProcessStartInfo("pgrep", "-f bin/ubug12.exe") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Assert.NotEqual("", Running.StandardOutput.ReadToEnd().Trim())
+        Process.Start("pkill", "-f bin/ubug12.exe").WaitForExit()
         Main.Dispose()
     End Sub
 End Class

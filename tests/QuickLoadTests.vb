@@ -52,7 +52,7 @@ Public Class QuickLoadTests
             Dim Run As Process = Board.Run("QuickLoad.exe", "-c1 -p120:140 " & File)
             Try
                 Board.Flash(Function(f) f(&H4000) = 1)
-                Dim Window As String = Line.X("search --sync --name ^QuickLoad$").Split(CChar(vbLf))(0)
+                Dim Window As String = Line.X("search --sync --onlyvisible --pid " & Run.Id & " --name ^QuickLoad$").Split(CChar(vbLf))(0)
                 Dim Geometry As String = Line.X("getwindowgeometry " & Window)
                 Assert.Contains("Position: 120,140", Geometry)
                 Assert.False(Run.HasExited)
@@ -66,7 +66,7 @@ Public Class QuickLoadTests
     Public Sub BadPortNumberStopsBeforeTheBoard()
         Using Board As Line = Line.Board()
             Dim Run As Process = Board.Run("QuickLoad.exe", "-cX " & WriteFile(Line.Record("S2", &H4000, Bytes(1, 1))))
-            Dim Box As String = Line.X("search --sync --name ^QuickLoad$").Split(CChar(vbLf))(0)
+            Dim Box As String = Line.X("search --sync --onlyvisible --pid " & Run.Id & " --name ^QuickLoad$").Split(CChar(vbLf))(0)
             Threading.Thread.Sleep(500)
             Line.X("key --window " & Box & " Return")
             Assert.True(Run.WaitForExit(10000))

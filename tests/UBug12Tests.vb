@@ -141,7 +141,7 @@ Public Class UBug12Tests
             Dim Run As Process = Board.Run("uBug12.exe", "")
             Try
                 Threading.Thread.Sleep(3000)
-                Line.X("search --sync --onlyvisible --name ^uBug12$ windowmove 0 0")
+                Line.X("search --sync --onlyvisible --pid " & Run.Id & " --name ^uBug12$ windowmove 0 0 windowraise")
                 Threading.Thread.Sleep(500)
                 Line.X("mousemove 12 10 click 1")
                 Threading.Thread.Sleep(500)

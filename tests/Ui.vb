@@ -68,7 +68,7 @@ Public Module Ui
     ''' <summary>Answers the next file dialog titled Title with Name, from another thread.</summary>
     Public Sub Answer(ByVal Title As String, ByVal Name As String)
         Dim Helper As New Threading.Thread(Sub()
-                                               Line.X("search --sync --onlyvisible --name ^" & Title & "$")
+                                               Line.X("search --sync --onlyvisible --name ""^" & Title & "$"" windowfocus")
                                                Threading.Thread.Sleep(700)
                                                Line.X("type --delay 10 """ & Name & """")
                                                Line.X("key Return")
