@@ -22,6 +22,8 @@ Public Class EditorTests
         Dim Edit As frmEdit = Main.MdiChildren.OfType(Of frmEdit)().Single()
         Assert.Equal("blink.nqb", Edit.Text)
         Assert.Equal("dim led as new dio(1)" & vbLf & "led.PIN_Out(1, 1)", Edit.seMain.Text)
+        Edit.seMain.Select(0, 3)
+        Assert.Equal(Drawing.Color.Blue.ToArgb(), Edit.seMain.SelectionColor.ToArgb())
         Main.ExecuteAppAction(Action.SelectAll)
         Assert.Contains("AppAction SelectAll", Main.rtbLog.Text)
         Main.Dispose()

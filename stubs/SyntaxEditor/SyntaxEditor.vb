@@ -394,6 +394,12 @@ Namespace ActiproSoftware.SyntaxEditor
             RaiseEvent TextChanged(Me, New DocumentModificationEventArgs)
         End Sub
 
+        ' Colours set before the control has its window are lost, so they are set again.
+        Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
+            MyBase.OnHandleCreated(e)
+            Rehighlight()
+        End Sub
+
         Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
             MyBase.OnSelectionChanged(e)
             If Busy = 0 Then RaiseEvent SelectionChanged(Me, New SelectionEventArgs)
