@@ -41,16 +41,20 @@ Public Class Rs232
     Public UseXonXoff As Boolean
     Public RxBufferThreshold As Integer = 1
 
-    ' One reader a file, kept for the life of the process: a thread blocked in a read cannot be
-    ' stopped, so a port that is closed and opened again goes on with the same reader.
+    ' One reader a file while any Rs232 of the process holds it open; the last Close stops it, so
+    ' that another program on the same port then gets what arrives.
     Private Class Line
         Public Received As New List(Of Byte)
         Public Output As FileStream
+        Public Input As FileStream
+        Public Reader As Thread
         Public Owner As Rs232
+        Public Owners As Integer
     End Class
     Private Shared Lines As New Dictionary(Of String, Line)
 
     Private mLine As Line
+    Private mName As String
     Private mInput As Byte() = New Byte() {}
     Private mEvents As Boolean
     Private mContext As SynchronizationContext
@@ -86,14 +90,16 @@ Public Class Rs232
             If Not Lines.ContainsKey(Name) Then
                 Dim NewLine As New Line
                 NewLine.Output = New FileStream(Name, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
-                Dim Input As New FileStream(Name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
-                Dim Reader As New Thread(Sub() ReadLine(NewLine, Input))
-                Reader.IsBackground = True
-                Reader.Start()
+                NewLine.Input = New FileStream(Name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
+                NewLine.Reader = New Thread(Sub() ReadLine(NewLine, NewLine.Input))
+                NewLine.Reader.IsBackground = True
+                NewLine.Reader.Start()
                 Lines(Name) = NewLine
             End If
             mLine = Lines(Name)
             mLine.Owner = Me
+            mLine.Owners += 1
+            mName = Name
         End SyncLock
     End Sub
 
@@ -140,8 +146,19 @@ Public Class Rs232
 
     Public Sub Close()
         If mLine Is Nothing Then Return
-        SyncLock mLine
-            If mLine.Owner Is Me Then mLine.Owner = Nothing
+        SyncLock Lines
+            SyncLock mLine
+                If mLine.Owner Is Me Then mLine.Owner = Nothing
+            End SyncLock
+            mLine.Owners -= 1
+            If mLine.Owners = 0 Then
+                ' Only an abort ends a read that waits on the file.
+                Lines.Remove(mName)
+                mLine.Reader.Abort()
+                mLine.Reader.Join(1000)
+                mLine.Input.Close()
+                mLine.Output.Close()
+            End If
         End SyncLock
         mLine = Nothing
         mEvents = False

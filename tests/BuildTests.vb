@@ -51,6 +51,9 @@ Public Class BuildTests
             Environment.SetEnvironmentVariable("COM1", Board.PortFile)
             SaveSetting("nqbasic", "loader", "comport", "1")
             Dim Main As frmMain = Ide.Start(Folder.Replace("/", "\") & "\blink.nqp")
+            ' A terminal on the board's port, once closed, leaves the port to QuickLoad.
+            Main.mnuTerminal.PerformClick()
+            Main.MdiChildren.OfType(Of frmTerminal)().Single().Close()
             Main.mnuBuildLoad.PerformClick()
             Dim Code As Byte() = Text.Encoding.ASCII.GetBytes("01_NanoCore12DX.nqb:1: //")
             Dim Flash As Byte() = Board.Flash(Function(f) f(&HFC000) = Asc("0"c) AndAlso f(&HFC001) = Asc("1"c))

@@ -13,6 +13,27 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub TheEditorTakesKeysOnceTheSplashHasGone()
+        Dim Source As String = TempFile("typed.nqb", "")
+        Dim Typed As String = Nothing
+        Ui.WhenShown(Function(f) TypeOf f Is frmMain AndAlso Not Application.OpenForms.OfType(Of frmSplash)().Any(),
+                     Sub(f)
+                         Try
+                             Dim Edit As frmEdit = Ide.Editor(CType(f, frmMain))
+                             Dim At As Drawing.Point = Edit.seMain.PointToScreen(New Drawing.Point(40, 40))
+                             Line.X("mousemove " & At.X & " " & At.Y & " click 1")
+                             Line.X("type --delay 20 ab")
+                             Ui.Pump(2000, Function() Edit.seMain.Text = "ab")
+                             Typed = Edit.seMain.Text
+                         Finally
+                             f.Dispose()
+                         End Try
+                     End Sub)
+        Startup.Main({Source.Replace("/", "\")})
+        Assert.Equal("ab", Typed)
+    End Sub
+
+    <Fact>
     Public Sub ArgumentsShowLogAndExportAndOpenAFile()
         Dim Source As String = TempFile("blink.nqb", "dim led as new dio(1)" & vbCrLf & "led.PIN_Out(1, 1)")
         Dim Main As frmMain = Ide.Start("-log", "-edit", Source.Replace("/", "\"))
@@ -36,7 +57,7 @@ Public Class EditorTests
 End Class
 
 Public Class EditingTests
-    Private Shared Function Popup(ByVal Menu As ContextMenu) As String()
+    Private Shared Function Popup(ByVal Menu As Menu) As String()
         Menu.GetType().GetMethod("OnPopup", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Menu, New Object() {EventArgs.Empty})
         Return Menu.MenuItems.Cast(Of MenuItem)().Where(Function(m) m.Visible).Select(Function(m) m.Text).ToArray()
     End Function
@@ -68,6 +89,32 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub MenusOverAMaximizedEditorShowWhatTheirPopupsCompute()
+        Dim Main As frmMain = Ide.Start()
+        Popup(Main.mnuFile)
+        Dim Edit As frmEdit = Ide.NewEditor(Main, "a")
+        Assert.Equal(FormWindowState.Maximized, Edit.WindowState)
+        Dim Shown As MainMenu = CType(GetType(Form).GetProperty("ActiveMenu", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Main), MainMenu)
+        Dim File As MenuItem = Shown.MenuItems.Cast(Of MenuItem)().Single(Function(m) m.Text = Main.mnuFile.Text)
+        Assert.NotSame(Main.mnuFile, File)
+        Popup(File)
+        Assert.Equal({"New File", "Save File", "Save File As", "Open File", "Print", "Print Preview", "Page Setup", "Exit"},
+                     File.MenuItems.Cast(Of MenuItem)().Where(Function(m) m.Enabled AndAlso m.Visible AndAlso m.Text <> "-").Select(Function(m) m.Text).ToArray())
+        Main.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub TabInsertsOneTab()
+        Dim Main As frmMain = Ide.Start()
+        Dim Edit As frmEdit = Ide.NewEditor(Main, "a")
+        Edit.seMain.Focus()
+        Line.X("key --delay 20 b Tab c")
+        Ui.Pump(2000, Function() Edit.seMain.Text.EndsWith("c"))
+        Assert.Equal("ab" & vbTab & "c", Edit.seMain.Text)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub OpenFileFromTheDialogAndExportRtfAndHtml()
         Dim Source As String = TempFile("show.nqb", "dim s as new sci(9600) // line")
         Dim Main As frmMain = Ide.Start("-edit")
@@ -90,8 +137,9 @@ Public Class EditingTests
     Public Sub PrintPreviewPrintAndPageSetupUseTheEditorsDocument()
         Dim Main As frmMain = Ide.Start()
         Dim Edit As frmEdit = Ide.NewEditor(Main, "one" & vbLf & "two")
+        ' Whether each job that ends went to a preview.
         Dim Printed As New List(Of Boolean)
-        AddHandler Edit.seMain.PrintSettings.PrintDocument.EndPrint, Sub() Printed.Add(True)
+        AddHandler Edit.seMain.PrintSettings.PrintDocument.EndPrint, Sub(s, e) Printed.Add(CType(s, Drawing.Printing.PrintDocument).PrintController.IsPreview)
         Dim Preview As PrintPreviewDialog = Nothing
         Ui.WhenShown(Function(f) TypeOf f Is PrintPreviewDialog, Sub(f)
                                                                     Preview = CType(f, PrintPreviewDialog)
@@ -101,7 +149,7 @@ Public Class EditingTests
         Main.ExecuteAppAction(frmMain.AppAction.PrintPreview)
         Assert.Same(Edit.seMain.PrintSettings.PrintDocument, Preview.Document)
         Assert.Equal("nqBasic - Untitled", Preview.Document.DocumentName)
-        Assert.NotEmpty(Printed)
+        Assert.Equal({True}, Printed)
         Assert.Equal(ActiproSoftware.SyntaxEditor.WordWrapType.None, Edit.seMain.WordWrap)
         ' Print goes through the print dialog to the machine's printer (a CUPS PDF printer).
         Printed.Clear()
@@ -111,7 +159,7 @@ Public Class EditingTests
                                                        Ui.AllControls(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "OK").PerformClick()
                                                    End Sub)
         Main.ExecuteAppAction(frmMain.AppAction.Print)
-        Assert.NotEmpty(Printed)
+        Assert.Equal({False}, Printed)
         Dim Margins As String = Nothing
         Ui.WhenShown(Function(f) f.Text = "Page Setup", Sub(f)
                                                             Margins = Edit.seMain.PrintSettings.PrintDocument.DefaultPageSettings.Margins.ToString()

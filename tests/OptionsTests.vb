@@ -49,6 +49,21 @@ Public Class OptionsTests
     End Sub
 
     <Fact>
+    Public Sub TheEditorTakesKeysAfterOptionsAndAbout()
+        Dim Main As frmMain = Ide.Start()
+        Dim Edit As frmEdit = Ide.NewEditor(Main, "")
+        WithOptions(Main, frmMain.AppAction.OptionsEditor, Sub(Options)
+                                                         End Sub)
+        Ui.WhenShown(Function(f) TypeOf f Is frmAbout, Sub(f) Ui.Raise(CType(f, frmAbout).Label1, "OnClick", EventArgs.Empty))
+        Main.mnuAbout.PerformClick()
+        Edit.seMain.Focus()
+        Line.X("type --delay 20 ab")
+        Ui.Pump(2000, Function() Edit.seMain.Text = "ab")
+        Assert.Equal("ab", Edit.seMain.Text)
+        Main.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub TargetTabShowsAndSavesTheTargetIni()
         Dim Main As frmMain = Ide.Start()
         Dim Ini As String = AppDomain.CurrentDomain.BaseDirectory & "targets/01_NanoCore12DX.ini"
@@ -91,7 +106,7 @@ Public Class OptionsTests
                                                           f.Close()
                                                       End Sub)
         Main.mnuAbout.PerformClick()
-        Assert.Equal("uBug12 Version 1.0", AboutText)
+        Assert.Equal("nqBASIC IDE Version 1.0", AboutText)
 
         ' Help > Content hands this folder to the file manager, a host program.
         Assert.True(IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "\docs\index.html"))

@@ -138,8 +138,11 @@ Public Class ProjectTests
         Edit.seMain.Select(Edit.seMain.TextLength, 0)
         Ide.TypeText(Edit, "0")
         Main.tvProjectTree.SelectedNode = Main.tvProjectTree.Nodes(0).Nodes(1)
+        Dim Question As Func(Of String) = Ui.NextMessage("Yes")
         Main.cmProj_Build.PerformClick()
+        Assert.Equal("Save all files in project before building?", Question())
         Assert.Equal("a = 10", IO.File.ReadAllText(Path.GetDirectoryName(Project.Replace("\", "/")) & "/main.nqb"))
+        Assert.EndsWith("Build Successful", Main.rtbBuildStatus.Text)
 
         Ui.Answer("Open", Path.GetDirectoryName(Project.Replace("\", "/")) & "/extra.nqb")
         Main.cmProj_AddFile.PerformClick()

@@ -8,6 +8,7 @@ Public Class TerminalRegisterTests
             Environment.SetEnvironmentVariable("COM1", First.PortFile)
             Environment.SetEnvironmentVariable("COM2", Second.PortFile)
             Dim Main As frmMain = Ide.Start()
+            Assert.True(Main.mnuTerminal.Visible)
             Main.mnuTerminal.PerformClick()
             Dim Terminal As frmTerminal = Main.MdiChildren.OfType(Of frmTerminal)().Single()
             Assert.Equal("Terminal - COM1 9600", Terminal.Text)

@@ -8,7 +8,7 @@ Imports System.Windows.Forms
 ''' methods, and file dialogs are answered through the X server by xdotool.
 ''' </summary>
 Public Module Ui
-    Private Sub Raise(ByVal Target As Control, ByVal Name As String, ByVal Args As EventArgs)
+    Public Sub Raise(ByVal Target As Control, ByVal Name As String, ByVal Args As EventArgs)
         Target.GetType().GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Target, New Object() {Args})
     End Sub
 

@@ -426,7 +426,6 @@ Partial Public Class frmMain
         '
         Me.mnuTerminal.Index = 1
         Me.mnuTerminal.Text = "Terminal"
-        Me.mnuTerminal.Visible = False
         '
         'mnuuBug12
         '

@@ -8,8 +8,7 @@ Partial Public Class frmMain
         ExecuteAppAction(AppAction.ProjectSettings)
     End Sub
     Private Sub cmProj_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmProj_Build.Click
-        ' The selected node's text is looked up as a file name in FilesList.
-        Call SaveFile(CurrentProject.FilesList.Filenamed(tvProjectTree.SelectedNode.Text))
+        ExecuteAppAction(AppAction.Build)
     End Sub
     Private Sub cmProj_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmProj_Remove.Click
         If Not tvProjectTree.SelectedNode Is Nothing Then
@@ -140,6 +139,7 @@ Partial Public Class frmMain
         Else
             mnuFileSaveAll.Enabled = False
         End If
+        ShowMenuStates(sender, mnuFile)
     End Sub
 	Private Sub mnuEdit_Popup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEdit.Popup
         If ActiveMdiChild Is Nothing Then
@@ -180,6 +180,7 @@ Partial Public Class frmMain
             End If
 
         End If
+        ShowMenuStates(sender, mnuEdit)
 	End Sub
 	
     Private Sub mnuGoTo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuGoTo.Click
@@ -230,6 +231,7 @@ Partial Public Class frmMain
             mnuBuildProject.Enabled = False
             mnuBuildLoad.Enabled = False
         End If
+        ShowMenuStates(sender, mnuBuild)
     End Sub
     Private Sub mnuProject_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuProject.Popup
         ' Project Settings needs a project. Save Project also needs unsaved changes.
@@ -246,6 +248,17 @@ Partial Public Class frmMain
             mnuProjectSettings.Enabled = False
         End If
 
+        ShowMenuStates(sender, mnuProject)
+    End Sub
+    ''' <summary>
+    ''' Over a maximized editor Mono shows a merged copy of the main menu, so the states the Popup
+    ''' handlers set on the designer's items are copied onto the items of the menu that opened.
+    ''' </summary>
+    Private Sub ShowMenuStates(ByVal sender As Object, ByVal Source As MenuItem)
+        Dim Shown As MenuItem = CType(sender, MenuItem)
+        For i As Integer = 0 To Math.Min(Shown.MenuItems.Count, Source.MenuItems.Count) - 1
+            Shown.MenuItems(i).Enabled = Source.MenuItems(i).Enabled
+        Next
     End Sub
 	
     Private Sub mnuSaveFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveFile.Click

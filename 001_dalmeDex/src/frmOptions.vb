@@ -285,7 +285,7 @@ Public Class frmOptions
         Call UpdateTarget()
 
         ' Finally, close the window
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub cbBack_ColorChanged(ByVal sender As Object, ByVal e As ActiproSoftware.WinUICore.ColorPicker.ColorChangeEventArgs) Handles backColorButton.ColorChanged

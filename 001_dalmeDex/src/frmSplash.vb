@@ -21,8 +21,4 @@ Partial Public Class frmSplash
         End If
     End Sub
 
-    Private Sub frmSplash_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.LostFocus
-        Me.Focus()
-    End Sub
-
 End Class

@@ -315,8 +315,10 @@ Namespace ActiproSoftware.SyntaxEditor
             IO.File.WriteAllText(Path, Html.ToString())
         End Sub
 
+        ' Mono's preview leaves its own controller on the document, so each job sets the one it needs.
         Public Shadows Sub Print(ByVal ShowDialog As Boolean)
             PrintSettings.PrintDocument.DocumentName = PrintSettings.DocumentTitle
+            PrintSettings.PrintDocument.PrintController = New StandardPrintController
             If ShowDialog Then
                 Dim Dialog As New PrintDialog
                 Dialog.Document = PrintSettings.PrintDocument
@@ -327,6 +329,7 @@ Namespace ActiproSoftware.SyntaxEditor
 
         Public Sub PrintPreview()
             PrintSettings.PrintDocument.DocumentName = PrintSettings.DocumentTitle
+            PrintSettings.PrintDocument.PrintController = New StandardPrintController
             Dim Dialog As New PrintPreviewDialog
             Dialog.Document = PrintSettings.PrintDocument
             Dialog.ShowDialog(Me)
@@ -451,6 +454,9 @@ Namespace ActiproSoftware.SyntaxEditor
                 e.SuppressKeyPress = True
             ElseIf e.KeyCode = Keys.Delete AndAlso Not [ReadOnly] Then
                 Document.CurrentView.Delete()
+                e.Handled = True
+            ElseIf e.KeyData = Keys.Tab Then
+                ' OnKeyPress inserts the tab; handled here, Mono's own key handling adds none.
                 e.Handled = True
             ElseIf e.KeyCode >= Keys.PageUp AndAlso e.KeyCode <= Keys.Down Then
                 Typing = False
