@@ -15,6 +15,7 @@ Public Class UBug12Tests
         Dim Console As New Bug12
         Assert.Contains("Connected to COM1", Send(Console, "com 1"))
         Assert.Equal("COM 1", Console.Status.Panels(2).Text)
+        Assert.Equal("No Error", Console.Status.Panels(1).Text)
         Return Console
     End Function
 
@@ -34,6 +35,9 @@ Public Class UBug12Tests
             Send(Console, "mm 1000 12 34")
             Send(Console, "mmw 1002 5678")
             Assert.Contains("1000  12 34 56 78 00" & vbCrLf, Send(Console, "md 1000 5"))
+            Dim Block As String() = Send(Console, "md 1000 100").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Assert.Equal(17, Block.Length)
+            Assert.StartsWith("10F0  00", Block(16))
             Send(Console, "rm d 1234")
             Send(Console, "rm ccr 5")
             Dim Regs As String = Send(Console, "rm pc 4000")

@@ -138,11 +138,11 @@ Public Class CLI
     End Function
 
     Public Function FLoad() As String
-        Return Load(New LinearS2, "Linear", "S2 files (*.s2)|*.s2|All files (*.*)|*.*")
+        Return Load(New LinearS2, "Linear", "S2 files (*.s2)|*.s2;*.S2|All files (*.*)|*.*")
     End Function
 
     Public Function FLoad2() As String
-        Return Load(New BankedS2, "Banked", "S19 files (*.s19;*.s2)|*.s19;*.s2|All files (*.*)|*.*")
+        Return Load(New BankedS2, "Banked", "S19 files (*.s19;*.s2)|*.s19;*.s2;*.S19;*.S2|All files (*.*)|*.*")
     End Function
 
     ''' <summary>

@@ -153,8 +153,8 @@ Public Class SerMon
             serial.Write(Chr(13))
             serial.Read(3)
             inputstream = serial.InputStream
-            ' The reply to CR is 3 bytes: byte 1 is status and byte 2 the prompt. Byte 0 is not
-            ' examined.
+            ' The reply to CR is 3 bytes: byte 0 is the error, byte 1 status and byte 2 the prompt.
+            ErrorCode = inputstream(0)
             MonitorStatus = CInt(inputstream(1))
             If Not inputstream(2) = GT Then Throw New ApplicationException("Prompt not returned")
         Catch ex As Exception
@@ -349,7 +349,7 @@ Public Class SerMon
     ''' The reply carries length + 1 data bytes, then error, status and '&gt;'.
     ''' </summary>
     Public Function ReadBlock(ByVal address As Integer, ByVal length As Byte) As Byte()
-        Dim DataByte As Byte
+        Dim DataByte As Integer
         Dim inputstream(256) As Byte
         Dim returnstream(259) As Byte
         Dim outputstream(3) As Byte
