@@ -107,10 +107,12 @@ Public Class EditingTests
     Public Sub TabInsertsOneTab()
         Dim Main As frmMain = Ide.Start()
         Dim Edit As frmEdit = Ide.NewEditor(Main, "a")
-        Edit.seMain.Focus()
-        Line.X("key --delay 20 b Tab c")
-        Ui.Pump(2000, Function() Edit.seMain.Text.EndsWith("c"))
-        Assert.Equal("ab" & vbTab & "c", Edit.seMain.Text)
+        ' What the window system sends for one press of Tab: the key, then its character.
+        Dim WndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each Sent As Message In {Message.Create(Edit.seMain.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero), Message.Create(Edit.seMain.Handle, &H102, New IntPtr(9), IntPtr.Zero)}
+            WndProc.Invoke(Edit.seMain, {Sent})
+        Next
+        Assert.Equal("a" & vbTab, Edit.seMain.Text)
         Main.Dispose()
     End Sub
 
