@@ -44,6 +44,7 @@ Public Class Rs232
     ' One reader a file while any Rs232 of the process holds it open; the last Close stops it, so
     ' that another program on the same port then gets what arrives.
     Private Class Line
+        Public Name As String
         Public Received As New List(Of Byte)
         Public Output As FileStream
         Public Input As FileStream
@@ -54,7 +55,6 @@ Public Class Rs232
     Private Shared Lines As New Dictionary(Of String, Line)
 
     Private mLine As Line
-    Private mName As String
     Private mInput As Byte() = New Byte() {}
     Private mEvents As Boolean
     Private mContext As SynchronizationContext
@@ -88,10 +88,10 @@ Public Class Rs232
         Dim Name As String = Path.GetFullPath(PortFile(Port))
         SyncLock Lines
             If Not Lines.ContainsKey(Name) Then
-                Dim NewLine As New Line
+                Dim NewLine As New Line With {.Name = Name}
                 NewLine.Output = New FileStream(Name, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
                 NewLine.Input = New FileStream(Name, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1)
-                NewLine.Reader = New Thread(Sub() ReadLine(NewLine, NewLine.Input))
+                NewLine.Reader = New Thread(Sub() ReadLine(NewLine))
                 NewLine.Reader.IsBackground = True
                 NewLine.Reader.Start()
                 Lines(Name) = NewLine
@@ -99,16 +99,15 @@ Public Class Rs232
             mLine = Lines(Name)
             mLine.Owner = Me
             mLine.Owners += 1
-            mName = Name
         End SyncLock
     End Sub
 
-    Private Shared Sub ReadLine(ByVal Target As Line, ByVal Input As FileStream)
+    Private Shared Sub ReadLine(ByVal Target As Line)
         Dim Buffer(4095) As Byte
         Dim Count As Integer
         Do
             Try
-                Count = Input.Read(Buffer, 0, Buffer.Length)
+                Count = Target.Input.Read(Buffer, 0, Buffer.Length)
             Catch
                 Count = 0
             End Try
@@ -153,7 +152,7 @@ Public Class Rs232
             mLine.Owners -= 1
             If mLine.Owners = 0 Then
                 ' Only an abort ends a read that waits on the file.
-                Lines.Remove(mName)
+                Lines.Remove(mLine.Name)
                 mLine.Reader.Abort()
                 mLine.Reader.Join(1000)
                 mLine.Input.Close()
