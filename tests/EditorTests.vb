@@ -107,11 +107,14 @@ Public Class EditingTests
     Public Sub TabInsertsOneTab()
         Dim Main As frmMain = Ide.Start()
         Dim Edit As frmEdit = Ide.NewEditor(Main, "a")
-        ' What the window system sends for one press of Tab: the key, then its character.
+        ' What Mono sends for a press of Tab: sometimes the key alone, else the key, then its character.
         Dim WndProc As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
-        For Each Sent As Message In {Message.Create(Edit.seMain.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero), Message.Create(Edit.seMain.Handle, &H102, New IntPtr(9), IntPtr.Zero)}
+        Dim KeyDown As Message = Message.Create(Edit.seMain.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero)
+        For Each Sent As Message In {KeyDown, KeyDown, Message.Create(Edit.seMain.Handle, &H102, New IntPtr(9), IntPtr.Zero)}
             WndProc.Invoke(Edit.seMain, {Sent})
         Next
+        Assert.Equal("a" & vbTab & vbTab, Edit.seMain.Text)
+        Main.mnuEditUndo.PerformClick()
         Assert.Equal("a" & vbTab, Edit.seMain.Text)
         Main.Dispose()
     End Sub

@@ -456,8 +456,12 @@ Namespace ActiproSoftware.SyntaxEditor
                 Document.CurrentView.Delete()
                 e.Handled = True
             ElseIf e.KeyData = Keys.Tab Then
-                ' OnKeyPress inserts the tab; handled here, Mono's own key handling adds none.
+                ' The tab goes in here, where the key always arrives: Mono does not always send its
+                ' character, and a character that comes is suppressed, as is Mono's own key handling.
+                Typing = False
+                Replace("Typing", vbTab)
                 e.Handled = True
+                e.SuppressKeyPress = True
             ElseIf e.KeyCode >= Keys.PageUp AndAlso e.KeyCode <= Keys.Down Then
                 Typing = False
             End If
