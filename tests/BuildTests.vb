@@ -14,6 +14,8 @@ Public Class BuildTests
         Dim Folder As String = Project("a = 1" & vbCrLf & "led.PIN_Out(1, 1")
         Dim Main As frmMain = Ide.Start(Folder.Replace("/", "\") & "\blink.nqp")
         Dim Edit As frmEdit = Ide.Editor(Main)
+        ' A Terminal among the windows is passed over by the build.
+        Main.mnuTerminal.PerformClick()
         Dim Message As Func(Of String) = Ui.NextMessage()
         Main.ExecuteAppAction(frmMain.AppAction.Build)
         Assert.Equal("There was a build error!", Message())
@@ -47,6 +49,10 @@ Public Class BuildTests
     <Fact>
     Public Sub BuildAndLoadPutsTheProgramOnTheBoard()
         Dim Folder As String = Project("a = 1")
+        ' Without a project nothing is built, so nothing is loaded.
+        Dim Blank As frmMain = Ide.Start()
+        Blank.mnuBuildLoad.PerformClick()
+        Blank.Dispose()
         Using Board As Line = Line.Board()
             Environment.SetEnvironmentVariable("COM1", Board.PortFile)
             SaveSetting("nqbasic", "loader", "comport", "1")

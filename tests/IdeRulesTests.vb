@@ -4,11 +4,11 @@ Public Class IdeRulesTests
     <Fact>
     Public Sub ObjParserFindsObjectsOutsideCommentsAndStopsAtTheProgram()
         Dim Parser As New ObjParser
-        For Each Source As String In {"dim ser as new sci(9600)", "// dim a as new adc(1)", "dim b as new adc(1) // note", "/* dim c as new can(1)", "dim d as new pwm(1) */ dim e as new lcd(1)", "dim f as new nothing(1)"}
+        For Each Source As String In {"dim ser as new sci(9600)", "// dim a as new adc(1)", "dim b as new adc(1) // note", "/* dim c as new can(1)", "dim d as new pwm(1) */ dim e as new lcd(1)", "dim f as new nothing(1)", "dim base as new adc(2)", "dim renew as new dio(3)"}
             Assert.True(Parser.ParseLine(Source))
         Next
         Assert.False(Parser.ParseLine("sub main()"))
-        Assert.Equal({"SER:SCI", "B:ADC", "E:LCD"}, Parser.ObjRef.Select(Function(o) o.Name & ":" & o.Type.ToString()).ToArray())
+        Assert.Equal({"SER:SCI", "B:ADC", "E:LCD", "BASE:ADC", "RENEW:DIO"}, Parser.ObjRef.Select(Function(o) o.Name & ":" & o.Type.ToString()).ToArray())
     End Sub
 
     <Fact>

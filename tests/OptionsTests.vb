@@ -79,8 +79,13 @@ Public Class OptionsTests
             Saved.LoadIniFile(Ini)
             Assert.Equal("8192", Saved.GetKey(New IniKey("STACK", "configuration", IniKey.KeyTypeEnum.KeyInteger)))
             Assert.Equal("NanoCore12DX", Saved.GetKey(New IniKey("name", "desc", IniKey.KeyTypeEnum.KeyString)))
+            ' With no named target the list stays empty, and Ok closes the dialog.
+            IO.File.Move(Ini, Ini & ".off")
+            WithOptions(Main, frmMain.AppAction.OptionsTarget, Sub(Options) Shown = CStr(Options.cbTarget.Items.Count))
+            Assert.Equal("0", Shown)
             Main.Dispose()
         Finally
+            IO.File.Delete(Ini & ".off")
             IO.File.WriteAllText(Ini, Original)
         End Try
     End Sub

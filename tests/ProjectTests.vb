@@ -110,6 +110,14 @@ Public Class ProjectTests
                                                                         Ui.NextMessage("Yes")
                                                                         Settings.btnRm.PerformClick()
                                                                         Files.Add(List())
+                                                                        ' The main file is found under its own target after it moved; with
+                                                                        ' the list rebuilt, nothing is selected to remove or move.
+                                                                        Settings.LBFiles.SelectedIndex = 0
+                                                                        Settings.btnDn.PerformClick()
+                                                                        Settings.cbTarget.SelectedItem = "NanoCore12DX"
+                                                                        Settings.btnRm.PerformClick()
+                                                                        Settings.btnDn.PerformClick()
+                                                                        Files.Add(List())
                                                                         Settings.tbProjectName.Text = "lander"
                                                                         Settings.Close()
                                                                     End Sub)
@@ -117,9 +125,9 @@ Public Class ProjectTests
         Finally
             IO.File.Delete(Other)
         End Try
-        Assert.Equal({"01_NanoCore12DX.nqb,main.nqb", "02_Other.trg PLL:   8MHz 02_Other.nqb,main.nqb", "main.nqb,02_Other.nqb", "02_Other.nqb,main.nqb,extra.nqb", "02_Other.nqb,extra.nqb"}, Files)
+        Assert.Equal({"01_NanoCore12DX.nqb,main.nqb", "02_Other.trg PLL:   8MHz 02_Other.nqb,main.nqb", "main.nqb,02_Other.nqb", "02_Other.nqb,main.nqb,extra.nqb", "02_Other.nqb,extra.nqb", "01_NanoCore12DX.nqb,extra.nqb"}, Files)
         Assert.Equal("lander", Main.CurrentProject.Name)
-        Assert.Equal({"lander", "02_Other.nqb:Red", "extra.nqb:Black"}, TreeNames(Main))
+        Assert.Equal({"lander", "01_NanoCore12DX.nqb:Blue", "extra.nqb:Black"}, TreeNames(Main))
         Main.Dispose()
     End Sub
 

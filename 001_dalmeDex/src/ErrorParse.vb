@@ -39,6 +39,8 @@ Public Class ErrorParse
             If Not xFileReader Is Nothing Then
                 xFileReader.Close()
             End If
+            ' The failure becomes the one line of output, so the build shows it.
+            LineErrors = New String() {Ex.Message}
         End Try
     End Sub
 

@@ -33,6 +33,9 @@ Public Class ErrorParseSim
             If Not xFileReader Is Nothing Then
                 xFileReader.Close()
             End If
+            ' The failure is reported as the one error line.
+            LineErrors = New String() {Ex.Message}
+            Parse()
         End Try
     End Sub
     Private Sub Parse()

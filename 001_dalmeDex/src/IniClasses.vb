@@ -155,13 +155,13 @@ Public Class IniFileHandler
             ' Loading replaces IniData, so any keys added before, including a list passed to the
             ' constructor, are discarded.
             IniData = New IniDataList
-            Dim sr As System.IO.StreamReader = System.IO.File.OpenText(Filename)
-            Do While sr.Peek() <> -1
-                line = sr.ReadLine()
-                IniParse(line)
-                Console.WriteLine(line)
-            Loop
-            sr.Close()
+            Using sr As System.IO.StreamReader = System.IO.File.OpenText(Filename)
+                Do While sr.Peek() <> -1
+                    line = sr.ReadLine()
+                    IniParse(line)
+                    Console.WriteLine(line)
+                Loop
+            End Using
         Catch ex As Exception
             Throw ex
         End Try

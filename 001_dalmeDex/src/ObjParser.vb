@@ -27,6 +27,8 @@ Public Class ObjParser
 
     Public Function ParseLine(ByVal Line As String) As Boolean
         Line = Trim(Line.ToLower)
+        ' The code outside comments, which alone decides whether the scan goes on.
+        Dim Code As String = ""
 
         If InStr(Line, "*/") > 0 And InStr(Line, "/*") > 0 Then
             Line = Line.Substring(0, InStr(Line, "/*") - 1) & Line.Substring(InStr(Line, "*/") + 1)
@@ -34,12 +36,14 @@ Public Class ObjParser
 
         If InMultCom Then
             If InStr(Line, "*/") > 0 Then
-                ObjLook(Line.Substring(InStr(Line, "*/") + 1))
+                Code = Line.Substring(InStr(Line, "*/") + 1)
+                ObjLook(Code)
                 InMultCom = False
             End If
         Else
             If InStr(Line, "/*") > 0 Then
-                ObjLook(Line.Substring(0, InStr(Line, "/*") - 1))
+                Code = Line.Substring(0, InStr(Line, "/*") - 1)
+                ObjLook(Code)
                 InMultCom = True
             Else
                 ' Comment-only and blank lines return before KeepGoing, so they never end the
@@ -49,20 +53,20 @@ Public Class ObjParser
                 Else
 
                     If InStr(Line, "//") > 0 Then
-                        ObjLook(Line.Substring(0, InStr(Line, "//") - 1))
+                        Code = Line.Substring(0, InStr(Line, "//") - 1)
+                        ObjLook(Code)
                     Else
                         If Line = "" Then
                             Return True
                         Else
-                            ObjLook(Line)
+                            Code = Line
+                            ObjLook(Code)
                         End If
                     End If
                 End If
             End If
         End If
-        ' KeepGoing sees the whole line, including trailing // text and text inside a block
-        ' comment.
-        Return KeepGoing(Line)
+        Return KeepGoing(Code)
     End Function
 
 
@@ -76,15 +80,17 @@ Public Class ObjParser
                 Dim ObjConstructLen As Integer
                 Dim ObjNameStart As Integer
                 Dim ObjNameLen As Integer
-                ObjConstructStart = InStr(Line, "new") + 2
-                ObjConstructLen = InStr(Line, "(") - 1 - (InStr(Line, "new") + 2)
+                ' "as" and "new" are matched as whole words, so a name such as "base" or "renew"
+                ' keeps its letters.
+                ObjConstructStart = InStr(Line, " new ") + 3
+                ObjConstructLen = InStr(Line, "(") - 1 - (InStr(Line, " new ") + 3)
 
-                ObjNameStart = InStr(Line, "as")
+                ObjNameStart = InStr(Line, " as ")
                 ObjNameLen = InStr(Line, "dim")
                 If ObjNameStart > 0 And ObjNameLen > 0 Then
                     ' Name is the text between "dim" and "as", and type is the text between "new"
                     ' and "(". "dim ser as new sci(9600)" gives SER and SCI.
-                    ObjName = Trim(Line.Substring(InStr(Line, "dim") + 2, InStr(Line, "as") - 1 - (InStr(Line, "dim") + 2))).ToUpper
+                    ObjName = Trim(Line.Substring(InStr(Line, "dim") + 2, InStr(Line, " as ") - (InStr(Line, "dim") + 2))).ToUpper
                     ObjType = Trim(Line.Substring(ObjConstructStart, ObjConstructLen)).ToUpper
                     SetObj(ObjName, ObjType)
                 End If

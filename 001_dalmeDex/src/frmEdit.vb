@@ -494,10 +494,12 @@ Public Class frmEdit
                 Dim ParamNo As Integer
                 ListDesc = aContLister.GetConstList(SubRouteName.ToLower, ParamNo)
                 Dim xitem As ConstLister.ConstListUnit
-                For Each xitem In ListDesc.ContList
-                    xList.Add(New IntelliPromptMemberListItem(xitem.ConstName, 0, xitem.Description))
-                    Found = True
-                Next
+                If Not ListDesc.ContList Is Nothing Then
+                    For Each xitem In ListDesc.ContList
+                        xList.Add(New IntelliPromptMemberListItem(xitem.ConstName, 0, xitem.Description))
+                        Found = True
+                    Next
+                End If
                 ' MainDesc is shown even when the list is empty.
                 DirectCast(Me.ParentForm, frmMain).pDesc.Text = ListDesc.MainDesc
 

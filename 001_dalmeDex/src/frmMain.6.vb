@@ -7,7 +7,7 @@ Partial Public Class frmMain
     Private Sub cmProj_Prop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmProj_Prop.Click
         ExecuteAppAction(AppAction.ProjectSettings)
     End Sub
-    Private Sub cmProj_Save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmProj_Build.Click
+    Private Sub cmProj_Build_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmProj_Build.Click
         ExecuteAppAction(AppAction.Build)
     End Sub
     Private Sub cmProj_Remove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmProj_Remove.Click
@@ -167,6 +167,12 @@ Partial Public Class frmMain
                     mnuEditDelete.Enabled = True
                     mnuEditComment.Enabled = True
                     mnuEditUncomment.Enabled = True
+                Else
+                    mnuEditCut.Enabled = False
+                    mnuEditCopy.Enabled = False
+                    mnuEditDelete.Enabled = False
+                    mnuEditComment.Enabled = False
+                    mnuEditUncomment.Enabled = False
                 End If
 
             End If
@@ -589,7 +595,7 @@ Partial Public Class frmMain
         Dim f As Form
         FileAllreadyOpen = False
         If Not MdiChildren Is Nothing Then
-            For Each f In MdiChildren
+            For Each f In MdiChildren.OfType(Of frmEdit)()
                 xFile = f
                 ' Open editors are matched by file name only, not by path. The loop keeps running
                 ' after a match.

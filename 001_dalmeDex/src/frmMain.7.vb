@@ -245,9 +245,8 @@ Partial Public Class frmMain
 
     Private Sub UpdateAllSyntaxEditorLang()
         Dim ED As frmEdit
-        ' Each MDI child is cast to frmEdit here; any other form type among the children makes
-        ' this loop throw InvalidCastException.
-        For Each ED In Me.MdiChildren
+        ' Only the editors among the MDI children take the language; a Terminal is skipped.
+        For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
             ED.seMain.LanguageDomain.BeginUpdate()
             ED.seMain.LanguageDomain = aLang
             ED.seMain.LanguageDomain.EndUpdate()
@@ -344,7 +343,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Function Build() As Boolean
-        Build = True
+        Build = False
         If ProjectNotBlank Then
             If Not CurrentProject.isDirty Then
                 ClearHighLight()
@@ -447,7 +446,7 @@ Partial Public Class frmMain
     Private Sub HighlightErrors()
         Dim ED As frmEdit
         Dim ErrorLine As New ErrorParse.ErrorLine
-        For Each ED In Me.MdiChildren
+        For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
             For Each ErrorLine In ErrorLineData
                 ' Open windows are matched to project files by window handle, not by name; the
                 ' error's file name is looked up in the project list to get that handle.
@@ -464,7 +463,7 @@ Partial Public Class frmMain
 
     Private Sub ClearHighLight()
         Dim ED As frmEdit
-        For Each ED In Me.MdiChildren
+        For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
             ED.seMain.Document.Indicators.Clear()
         Next
     End Sub
@@ -482,7 +481,7 @@ Partial Public Class frmMain
             ' editor.
             If Not CurrentProject.FilesList.Filenamed(lvError.SelectedItems(0).SubItems(0).Text).Open Then OpenFile(CurrentProject.FilesList.Filenamed(lvError.SelectedItems(0).SubItems(0).Text))
 
-            For Each ED In Me.MdiChildren
+            For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
                 If ED.xFile.FileWindowHandle.Equals(CurrentProject.FilesList.Filenamed(lvError.SelectedItems(0).SubItems(0).Text).FileWindowHandle) Then
                     ' Only lines from 1 to the document's line count are used; anything else is
                     ' ignored and the caret does not move.
@@ -520,7 +519,7 @@ Partial Public Class frmMain
 
         For Each xFile In CurrentProject.FilesList
             If xFile.Open = True Then
-                For Each ED In Me.MdiChildren
+                For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
                     If ED.xFile.FileWindowHandle.Equals(xFile.FileWindowHandle) Then
                         ED.Close()
                     End If
@@ -540,7 +539,7 @@ Partial Public Class frmMain
                 TheEdit.xFile = CurrentProject.FilesList(oFile.ID)
                 TheEdit.Show()
             Else
-                For Each ED In Me.MdiChildren
+                For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
                     If ED.xFile.FileWindowHandle.Equals(oFile.FileWindowHandle) Then
                         ED.Activate()
                     End If
@@ -561,7 +560,7 @@ Partial Public Class frmMain
                         TheEdit.seMain.ReadOnly = True
                         TheEdit.Show()
                     Else
-                        For Each ED In Me.MdiChildren
+                        For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
                             If ED.xFile.FileWindowHandle.Equals(oFile.FileWindowHandle) Then
                                 ED.Activate()
                             End If
@@ -584,7 +583,7 @@ Partial Public Class frmMain
 #Region "Save"
     Private Sub SaveFile(ByVal fileToSave As File)
         Dim ED As frmEdit
-        For Each ED In Me.MdiChildren
+        For Each ED In Me.MdiChildren.OfType(Of frmEdit)()
             If ED.xFile.FileWindowHandle.Equals(fileToSave.FileWindowHandle) Then
                 ED.SaveFile()
             End If
@@ -618,12 +617,15 @@ Partial Public Class frmMain
     Private Sub OpenProject(ByVal projectFileName As String)
         CloseAllInProject()
         CurrentProject = New Project
-        ' A failed open only shows a message; the path is still added to the recent list and the
-        ' tree is rebuilt from the new Project object.
+        ' A failed open shows a message and leaves no project loaded; the path is not added to
+        ' the recent list.
         Try
             CurrentProject.OpenProject(projectFileName)
         Catch ex As Exception
             MsgBox("Error opening project", MsgBoxStyle.Critical, "nqBASIC")
+            ProjectNotBlank = False
+            tvProjectTree.Nodes.Clear()
+            Exit Sub
         End Try
         AddToRecentProjects(projectFileName)
         ProjectNotBlank = True

@@ -27,8 +27,8 @@ Partial Public Class frmNewProject
             End If
         Next
         ' Setting index 0 fires SelectedIndexChanged, which loads the first template's
-        ' description.
-        cbTarget.SelectedIndex = 0
+        ' description. With no template the list stays empty.
+        If cbTarget.Items.Count > 0 Then cbTarget.SelectedIndex = 0
     End Sub
 
     Private Sub frmNewProject_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

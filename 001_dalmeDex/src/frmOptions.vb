@@ -15,6 +15,8 @@ Public Class frmOptions
         InitializeComponent()
         'Add any initialization after the InitializeComponent() call
         ReDim HighlightStyles(1)
+        ' Without a language domain there are no styles to edit; the Load handler disables the tab.
+        If aLang Is Nothing Then Return
         Dim nIndex As Integer
         Dim aLanguage As SyntaxLanguage = aLang.Item(0)
 
@@ -192,8 +194,9 @@ Public Class frmOptions
             End If
         Next
 
-        ' Set the selected target to the targets in project file
-        cbTarget.SelectedIndex = IndexOfProjectTarget()
+        ' Set the selected target to the targets in project file; with no named target the list
+        ' stays empty and Targets holds only its one empty element.
+        If cbTarget.Items.Count > 0 Then cbTarget.SelectedIndex = IndexOfProjectTarget()
 
     End Sub
     'Returns the index of the project target
@@ -262,7 +265,7 @@ Public Class frmOptions
         End If
 
         ' End and update the look
-        aLang.EndUpdate()
+        If aLang IsNot Nothing Then aLang.EndUpdate()
 
         ' Set the port setting if required
         If rbPort.Checked Then
@@ -281,8 +284,8 @@ Public Class frmOptions
         End If
 
 
-        ' Also save the target settings
-        Call UpdateTarget()
+        ' Also save the target settings, when there is a target
+        If cbTarget.SelectedItem IsNot Nothing Then Call UpdateTarget()
 
         ' Finally, close the window
         Me.Close()

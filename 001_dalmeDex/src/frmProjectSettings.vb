@@ -24,6 +24,8 @@ Partial Public Class frmProjectSettings
     ''' into Targets.
     ''' </summary>
     Private Targets(0) As TargetType
+    ' The target whose main file the project holds; each target change sets it.
+    Private OldTargetFile As String
 
     Private Sub PopulateTargetCB()
 
@@ -52,8 +54,8 @@ Partial Public Class frmProjectSettings
         Next
 
         ' Setting SelectedIndex raises SelectedIndexChanged, so the main file is removed and
-        ' re-added while the dialog loads.
-        cbTarget.SelectedIndex = IndexOfProjectTarget()
+        ' re-added while the dialog loads. With no named target the list stays empty.
+        If cbTarget.Items.Count > 0 Then cbTarget.SelectedIndex = IndexOfProjectTarget()
 
     End Sub
 
@@ -119,9 +121,11 @@ Partial Public Class frmProjectSettings
         Me.lblTargetInfo.Text &= ControlChars.NewLine & "Map File Output " & (Val(iniTarget.GetKey(New IniKey("map", "compiler", IniKey.KeyTypeEnum.KeyInteger))) <> 0).ToString
         Me.lblTargetInfo.Text &= ControlChars.NewLine & "Asm Output " & (Val(iniTarget.GetKey(New IniKey("asm", "compiler", IniKey.KeyTypeEnum.KeyInteger))) <> 0).ToString
 
-        'Get the index of the main file in the current project
+        'Get the index of the main file in the current project, named after the target it was
+        'chosen for
+        If OldTargetFile Is Nothing Then OldTargetFile = TargetFile(cbTarget.SelectedItem)
         For Each fItem In fOwner.CurrentProject.FilesList
-            If fItem.Name.Substring(0, fItem.Name.Length - 4).ToUpper = TargetFile(cbTarget.SelectedItem).Substring(0, TargetFile(cbTarget.SelectedItem).Length - 4).ToUpper Then
+            If fItem.Name.Substring(0, fItem.Name.Length - 4).ToUpper = OldTargetFile.Substring(0, OldTargetFile.Length - 4).ToUpper Then
                 ' The last matching file wins. If none matches, iIndex stays 0 and the first
                 ' project file is the one removed.
                 iIndex = iCtr
@@ -136,6 +140,7 @@ Partial Public Class frmProjectSettings
 
         ' The device file shares the target's base name, with .trg in place of .ini.
         fOwner.CurrentProject.Device = TargetFile(cbTarget.SelectedItem).Substring(0, TargetFile(cbTarget.SelectedItem).Length - 4) & ".trg"
+        OldTargetFile = TargetFile(cbTarget.SelectedItem)
 
         UpdateLB()
 
@@ -174,8 +179,8 @@ Partial Public Class frmProjectSettings
     End Sub
 
     Private Sub btnDn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDn.Click
-        ' The last item cannot move down.
-        If LBFiles.SelectedIndex < LBFiles.Items.Count - 1 Then
+        ' The last item cannot move down, and nothing moves without a selection.
+        If LBFiles.SelectedIndex > -1 And LBFiles.SelectedIndex < LBFiles.Items.Count - 1 Then
             Dim iTemp As Integer = LBFiles.SelectedIndex + 1
             fOwner.CurrentProject.MoveFile(LBFiles.SelectedIndex, LBFiles.SelectedIndex + 1)
             UpdateLB()
@@ -185,6 +190,8 @@ Partial Public Class frmProjectSettings
 
     Private Sub btnRm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRm.Click
 
+        ' Nothing is selected after a target change, which rebuilds the list.
+        If LBFiles.SelectedIndex = -1 Then Exit Sub
         'Confirm removal
         If fOwner.CurrentProject.FilesList.Item(LBFiles.SelectedIndex).Editable Then
             If MsgBox("Do you wish to remove " & fOwner.CurrentProject.FilesList.Item(LBFiles.SelectedIndex).Name & " ?", MsgBoxStyle.YesNo, Application.ProductName) = MsgBoxResult.Yes Then
