@@ -65,11 +65,20 @@ Public Class QuickLoadTests
     <Fact>
     Public Sub BadPortNumberStopsBeforeTheBoard()
         Using Board As Line = Line.Board()
-            Dim Run As Process = Board.Run("QuickLoad.exe", "-cX " & WriteFile(Line.Record("S2", &H4000, Bytes(1, 1))))
-            Dim Box As String = Line.X("search --sync --onlyvisible --pid " & Run.Id & " --name ^QuickLoad$").Split(CChar(vbLf))(0)
-            Threading.Thread.Sleep(500)
-            Line.X("key --window " & Box & " Return")
-            Assert.True(Run.WaitForExit(10000))
+            ' A number that is no number, and a port that is not there: each is told in a message,
+            ' whose Escape ends the program.
+            For Each Port As String In {"-cX", "-c9"}
+                Dim Run As Process = Board.Run("QuickLoad.exe", Port & " " & WriteFile(Line.Record("S2", &H4000, Bytes(1, 1))))
+                Dim Box As String = ""
+                Dim Deadline As Date = Now.AddSeconds(30)
+                While Box = "" AndAlso Not Run.HasExited AndAlso Now < Deadline
+                    Box = Line.X("search --onlyvisible --pid " & Run.Id & " --name ^QuickLoad$").Split(CChar(vbLf))(0)
+                End While
+                Threading.Thread.Sleep(500)
+                Line.X("key --window " & Box & " Escape")
+                Assert.True(Run.WaitForExit(10000))
+                Assert.NotEqual("", Box)
+            Next
             Assert.False(IO.File.Exists(Board.FlashFile))
         End Using
     End Sub

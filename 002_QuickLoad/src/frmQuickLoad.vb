@@ -181,8 +181,8 @@ Public Class frmQuickLoad
         End Try
     End Sub
     ''' <summary>
-    ''' True only when Init returns without an exception. A timeout prompts the user and Cancel ends
-    ''' the program. Other errors return False with no prompt, so StartLoad retries at once.
+    ''' True only when Init returns without an exception. A timeout, or any other error with its
+    ''' message, prompts the user: Cancel ends the program and OK lets StartLoad retry.
     ''' </summary>
     Private Function Poll() As Boolean
         Poll = True
@@ -192,6 +192,7 @@ Public Class frmQuickLoad
             If MsgBox("Please place the target in load mode and press reset", vbOKCancel, "QuickLoad") = vbCancel Then End
             Poll = False
         Catch e As Exception
+            If MsgBox(e.Message, vbOKCancel, "QuickLoad") = vbCancel Then End
             Poll = False
         Finally
         End Try
