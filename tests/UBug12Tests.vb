@@ -51,7 +51,9 @@ Public Class UBug12Tests
 
     <Fact>
     Public Sub RunControlAndFlashCommandsDriveTheBoard()
-        Using Board As Line = Line.Board()
+        ' The bytes that reach the board are kept, to see that each command goes out alone.
+        Dim Sent As String = Path.GetTempFileName()
+        Using Board As New Line("SYSTEM:""tee " & Sent & " | mono " & Path.Combine(Line.Here, "Board.exe") & """")
             Dim Console As Bug12 = Connected(Board)
             Assert.Contains("Running", Send(Console, "g 4000"))
             Assert.Contains("Error: Command Not Allowed in Run Mode", Send(Console, "rd"))
@@ -68,6 +70,8 @@ Public Class UBug12Tests
             Assert.Contains("Byte Write Access to Nonvolatile Memory", Send(Console, "mm 8000 1"))
             Assert.Contains("Flash erased", Send(Console, "erase"))
             Assert.Contains("MC9S12DP256/512 Rev 1.0", Send(Console, "device"))
+            ' Go, Read Regs, Halt, Trace with its Read Regs, then Reset and the CR after its output.
+            Assert.Contains("B1A9B3B2A9B40D", BitConverter.ToString(IO.File.ReadAllBytes(Sent)).Replace("-", ""))
         End Using
     End Sub
 

@@ -576,7 +576,7 @@ Public Class SerMon
     ''' No reply is read here. The next command clears the input buffer before it writes.
     ''' </summary>
     Public Function Go() As Boolean
-        Dim outputstream(1) As Byte
+        Dim outputstream(0) As Byte
         Go = True
         Try
             outputstream(0) = G
@@ -593,7 +593,7 @@ Public Class SerMon
     Public Function Trace() As Boolean
         Trace = True
         Dim inputstream(4) As Byte
-        Dim outputstream(1) As Byte
+        Dim outputstream(0) As Byte
         Try
             outputstream(0) = TRC
             Me.serial.ClearInputBuffer()
@@ -612,7 +612,7 @@ Public Class SerMon
     Public Function Halt() As Boolean
         Halt = True
         Dim inputstream(4) As Byte
-        Dim outputstream(1) As Byte
+        Dim outputstream(0) As Byte
         Try
             outputstream(0) = HLT
             Me.serial.ClearInputBuffer()
@@ -635,7 +635,7 @@ Public Class SerMon
     Public Function Reset() As Boolean
         Dim inputstream(3) As Byte
         Dim asciBuf(1) As Byte
-        Dim outputstream(1) As Byte
+        Dim outputstream(0) As Byte
         Reset = True
         ' A nonzero seed makes the loop read at least once.
         asciBuf(0) = &H1
@@ -647,8 +647,8 @@ Public Class SerMon
                 Me.serial.Read(1)
                 asciBuf = Me.serial.InputStream
             End While
-            ' Element 1 becomes CR only after the zero byte has been seen.
-            outputstream(1) = CR
+            ' CR is sent alone, only after the zero byte has been seen.
+            outputstream(0) = CR
             Me.serial.Write(outputstream)
             Me.serial.Read(3)
             inputstream = Me.serial.InputStream

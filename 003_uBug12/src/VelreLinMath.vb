@@ -53,7 +53,7 @@ Module VelreLinMath
     Public Function IntToBin(ByVal data As Integer) As Byte()
         Dim b1 As Int32
         Dim b2 As Int32
-        Dim arbResult(2) As Byte
+        Dim arbResult(1) As Byte
         ' Splits into high and low byte, e.g. 4660 gives 18 and 52. Data must be 0 to 65535, or
         ' storing into a Byte overflows.
         b1 = data \ 256

@@ -75,7 +75,7 @@ Module Board
             Return
         End If
         ' After a reset the monitor waits for a CR; bytes before it are lost.
-        If InReset OrElse Command = 0 Then Return
+        If InReset Then Return
         Dim RegisterCommand As Boolean = (Command >= &HA9 AndAlso Command <= &HAF) OrElse Command = &HB2
         If RegisterCommand AndAlso Status = UPR Then
             Skip(Command)
