@@ -150,12 +150,12 @@ Public Class SerMon
             If serial.IsOpen = False Then serial.Open()
             ' Input is cleared before each command so the fixed-offset parse sees only this reply.
             serial.ClearInputBuffer()
-            serial.Write(Chr(13))
+            serial.Write(Chr(CR))
             serial.Read(3)
             inputstream = serial.InputStream
             ' The reply to CR is 3 bytes: byte 0 is the error, byte 1 status and byte 2 the prompt.
             ErrorCode = inputstream(0)
-            MonitorStatus = CInt(inputstream(1))
+            MonitorStatus = inputstream(1)
             If Not inputstream(2) = GT Then Throw New ApplicationException("Prompt not returned")
         Catch ex As Exception
             Throw ex
@@ -230,7 +230,7 @@ Public Class SerMon
             Me.serial.Read(5)
             inputstream = Me.serial.InputStream
             ' High byte times 256 plus low byte; for example &H12, &H34 gives &H1234.
-            ReadWord = inputstream(0) * Dx128Rev10 + inputstream(1)
+            ReadWord = inputstream(0) * 256 + inputstream(1)
             ErrorCode = inputstream(2)
             If Not Me.ErrorCode = Errors.NE Then Throw New ApplicationException(ErrorText(Me.ErrorCode))
             MonitorStatus = inputstream(3)
@@ -280,8 +280,8 @@ Public Class SerMon
             outputstream(2) = VelreLinMath.IntToBin(address)(1)
             ' For example &H1234 gives &H12 here and &H34 below. Values below 0 or above &HFFFF
             ' make CByte throw OverflowException before anything is sent.
-            outputstream(3) = CByte(data \ Dx128Rev10)
-            outputstream(4) = CByte(data - (data \ Dx128Rev10) * Dx128Rev10)
+            outputstream(3) = CByte(data \ 256)
+            outputstream(4) = CByte(data - (data \ 256) * 256)
             Me.serial.ClearInputBuffer()
             Me.serial.Write(outputstream)
             Me.serial.Read(3)
@@ -310,7 +310,7 @@ Public Class SerMon
             Me.serial.Read(5)
 
             inputstream = Me.serial.InputStream
-            ReadNext = inputstream(0) * Dx128Rev10 + inputstream(1)
+            ReadNext = inputstream(0) * 256 + inputstream(1)
             ErrorCode = inputstream(2)
             If Not Me.ErrorCode = Errors.NE Then Throw New ApplicationException(ErrorText(Me.ErrorCode))
             MonitorStatus = inputstream(3)
@@ -425,11 +425,11 @@ Public Class SerMon
             Me.serial.Write(outputstream)
             Me.serial.Read(14)
             inputstream = Me.serial.InputStream
-            ReadRegs.SP = inputstream(0) * Dx128Rev10 + inputstream(1)
-            ReadRegs.PC = inputstream(2) * Dx128Rev10 + inputstream(3)
-            ReadRegs.IY = inputstream(4) * Dx128Rev10 + inputstream(5)
-            ReadRegs.IX = inputstream(6) * Dx128Rev10 + inputstream(7)
-            ReadRegs.D = inputstream(8) * Dx128Rev10 + inputstream(9)
+            ReadRegs.SP = inputstream(0) * 256 + inputstream(1)
+            ReadRegs.PC = inputstream(2) * 256 + inputstream(3)
+            ReadRegs.IY = inputstream(4) * 256 + inputstream(5)
+            ReadRegs.IX = inputstream(6) * 256 + inputstream(7)
+            ReadRegs.D = inputstream(8) * 256 + inputstream(9)
             ReadRegs.CCR = inputstream(10)
             ErrorCode = inputstream(11)
             If Not Me.ErrorCode = Errors.NE Then Throw New ApplicationException(ErrorText(Me.ErrorCode))
@@ -600,7 +600,7 @@ Public Class SerMon
             Me.serial.Write(outputstream)
             Me.serial.Read(3)
             inputstream = Me.serial.InputStream
-            ErrorCode = CByte(inputstream(0))
+            ErrorCode = inputstream(0)
             If Not Me.ErrorCode = Errors.NE Then Trace = False : Throw New ApplicationException(ErrorText(Me.ErrorCode))
             MonitorStatus = inputstream(1)
             If Not inputstream(2) = GT Then Trace = False : Throw New ApplicationException("Prompt not returned")
@@ -672,7 +672,7 @@ Public Class SerMon
         EraseAll = True
         Me.serial.Timeout = LongTimeOut
         Try
-            outputstream(0) = &HB6
+            outputstream(0) = EA
             Me.serial.ClearInputBuffer()
             Me.serial.Write(outputstream)
             Me.serial.Read(3)
@@ -703,13 +703,13 @@ Public Class SerMon
         Dim outputstream(0) As Byte
 
         Try
-            outputstream(0) = &HB7
+            outputstream(0) = DI
             Me.serial.ClearInputBuffer()
             Me.serial.Write(outputstream)
             Me.serial.Read(6)
             inputstream = Me.serial.InputStream
             ' ID is high times 256 plus low; for example &H01, &H00 gives &H100.
-            DeviceInfo = DeviceName(inputstream(1) * Dx128Rev10 + inputstream(2))
+            DeviceInfo = DeviceName(inputstream(1) * 256 + inputstream(2))
             ErrorCode = inputstream(3)
             If Not Me.ErrorCode = Errors.NE Then Throw New ApplicationException(ErrorText(Me.ErrorCode))
             MonitorStatus = inputstream(4)
@@ -727,7 +727,7 @@ Public Class SerMon
         Dim outputstream(0) As Byte
         Me.serial.Timeout = LongTimeOut
         Try
-            outputstream(0) = &HB8
+            outputstream(0) = EFP
             Me.serial.ClearInputBuffer()
             Me.serial.Write(outputstream)
             Me.serial.Read(3)
@@ -752,7 +752,7 @@ Public Class SerMon
         Dim outputstream(0) As Byte
         serial.Timeout = LongTimeOut
         Try
-            outputstream(0) = &HB9
+            outputstream(0) = EE
             Me.serial.ClearInputBuffer()
             Me.serial.Write(outputstream)
             Me.serial.Read(3)
