@@ -64,7 +64,7 @@ Public Class frmQuickLoad
                 If Current.Programmable Then
                     PageCount = PageCount + 128
                     If Current.PPage <> CPage Then
-                        SerMonInt.WriteByte(&H30, CByte(Current.PPage))
+                        SerMonInt.WriteByte(&H30, Current.PPage)
                         CPage = Current.PPage
                     End If
 
@@ -74,7 +74,7 @@ Public Class frmQuickLoad
                         For J = 128 To 255
                             CData(J - 128) = Current.Data(J)
                         Next
-                        SerMonInt.WriteBlock(Current.StartAddress + 49152 + 128, CShort(127), CData)
+                        SerMonInt.WriteBlock(Current.StartAddress + 49152 + 128, 127, CData)
                     Else
                         ' Other pages go to offset + 32768, e.g. image address &H4100 gives page 1
                         ' and target address &H8100.
@@ -128,7 +128,7 @@ Public Class frmQuickLoad
                 If Current.Programmable Then
                     PageCount = PageCount + 128
                     If Current.PPage <> CPage Then
-                        SerMonInt.WriteByte(&H30, CByte(Current.PPage))
+                        SerMonInt.WriteByte(&H30, Current.PPage)
                         CPage = Current.PPage
                     End If
 
@@ -136,7 +136,7 @@ Public Class frmQuickLoad
                         For J = 128 To 255
                             CData(J - 128) = Current.Data(J)
                         Next
-                        SerMonInt.WriteBlock(Current.StartAddress + 49152 + 128, CShort(127), CData)
+                        SerMonInt.WriteBlock(Current.StartAddress + 49152 + 128, 127, CData)
                     Else
                         SerMonInt.WriteBlock(Current.StartAddress + 32768, CShort(Current.ByteCount), Current.Data)
                     End If

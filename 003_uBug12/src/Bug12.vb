@@ -26,7 +26,7 @@ Partial Public Class Bug12
     End Sub
 
     Private Sub txtInterface_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtInterface.KeyPress
-        If e.KeyChar = ChrW(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             e.Handled = True
             ' Blank input is neither stored nor sent; the command is stored as typed but sent
             ' upper-cased.
@@ -39,7 +39,7 @@ Partial Public Class Bug12
                 Me.txtInterface.Text = ""
                 ' Repaint now so the box shows empty before Par.Command returns.
                 txtInterface.Refresh()
-                Me.txtDisplay.AppendText(">" & temp & Chr(13) & Chr(10))
+                Me.txtDisplay.AppendText(">" & temp & vbCrLf)
                 Me.txtDisplay.AppendText(Par.Command(temp.ToUpper))
                 Me.txtDisplay.Focus()
                 Me.txtInterface.Focus()

@@ -175,7 +175,7 @@ Public Class CLI
                     End If
                     If I = 1024 * 1024 - 256 Then
                         Array.Copy(Current.Data, 128, CData, 0, 128)
-                        SerMonInt.WriteBlock(Current.StartAddress + 49152 + 128, CShort(127), CData)
+                        SerMonInt.WriteBlock(Current.StartAddress + 49152 + 128, 127, CData)
                     Else
                         SerMonInt.WriteBlock(Current.StartAddress + 32768, CShort(Current.ByteCount), Current.Data)
                     End If
