@@ -18,7 +18,7 @@ Public Class frmTerminal
     ''' <summary>
     ''' These are public so a caller can set them before Load opens the port.
     ''' </summary>
-    Public iBaudRate As Integer = 9600
+    Public iBaudRate As Integer = Baudrate.BAUD9600
     Public iComPort As Integer = 1
 
     Public Sub New(ByVal fParent As frmMain)
@@ -62,21 +62,21 @@ Public Class frmTerminal
         End Select
 
         Select Case iBaudRate
-            Case 1200
+            Case Baudrate.BAUD1200
                 cmuBaud_1200.Checked = True
-            Case 2400
+            Case Baudrate.BAUD2400
                 cmuBaud_2400.Checked = True
-            Case 4800
+            Case Baudrate.BAUD4800
                 cmuBaud_4800.Checked = True
-            Case 9600
+            Case Baudrate.BAUD9600
                 cmuBaud_9600.Checked = True
-            Case 19200
+            Case Baudrate.BAUD19200
                 cmuBaud_19200.Checked = True
-            Case 38400
+            Case Baudrate.BAUD38400
                 cmuBaud_38400.Checked = True
-            Case 57600
+            Case Baudrate.BAUD57600
                 cmuBaud_57600.Checked = True
-            Case 115200
+            Case Baudrate.BAUD115200
                 cmuBaud_115200.Checked = True
 
         End Select
@@ -200,7 +200,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_1200_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_1200.Click
         UncheckAllBaudrates()
         cmuBaud_1200.Checked = True
-        iBaudRate = 1200
+        iBaudRate = Baudrate.BAUD1200
         ' Closing and reopening applies the new rate at once. If the reopen fails, the form stays
         ' disconnected.
         Disconnect()
@@ -210,7 +210,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_2400_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_2400.Click
         UncheckAllBaudrates()
         cmuBaud_2400.Checked = True
-        iBaudRate = 2400
+        iBaudRate = Baudrate.BAUD2400
         Disconnect()
         Connect()
     End Sub
@@ -218,7 +218,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_4800_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_4800.Click
         UncheckAllBaudrates()
         cmuBaud_4800.Checked = True
-        iBaudRate = 4800
+        iBaudRate = Baudrate.BAUD4800
         Disconnect()
         Connect()
     End Sub
@@ -226,7 +226,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_9600_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_9600.Click
         UncheckAllBaudrates()
         cmuBaud_9600.Checked = True
-        iBaudRate = 9600
+        iBaudRate = Baudrate.BAUD9600
         Disconnect()
         Connect()
     End Sub
@@ -234,7 +234,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_19200_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_19200.Click
         UncheckAllBaudrates()
         cmuBaud_19200.Checked = True
-        iBaudRate = 19200
+        iBaudRate = Baudrate.BAUD19200
         Disconnect()
         Connect()
     End Sub
@@ -242,7 +242,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_38400_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_38400.Click
         UncheckAllBaudrates()
         cmuBaud_38400.Checked = True
-        iBaudRate = 38400
+        iBaudRate = Baudrate.BAUD38400
         Disconnect()
         Connect()
     End Sub
@@ -250,7 +250,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_57600_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_57600.Click
         UncheckAllBaudrates()
         cmuBaud_57600.Checked = True
-        iBaudRate = 57600
+        iBaudRate = Baudrate.BAUD57600
         Disconnect()
         Connect()
     End Sub
@@ -258,7 +258,7 @@ Public Class frmTerminal
     Private Sub cmuBaud_115200_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmuBaud_115200.Click
         UncheckAllBaudrates()
         cmuBaud_115200.Checked = True
-        iBaudRate = 115200
+        iBaudRate = Baudrate.BAUD115200
         Disconnect()
         Connect()
     End Sub
