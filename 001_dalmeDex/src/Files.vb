@@ -70,7 +70,7 @@ Public Class Files
             Return CType(List.Item(index), File)
         End Get
         Set(ByVal Value As File)
-            List.Item(index) = CType(Value, File)
+            List.Item(index) = Value
         End Set
     End Property
 End Class

@@ -78,16 +78,16 @@ Public Class ObjParser
                 Dim ObjType As String
                 Dim ObjConstructStart As Integer
                 Dim ObjConstructLen As Integer
-                Dim ObjNameStart As Integer
-                Dim ObjNameLen As Integer
+                Dim AsStart As Integer
+                Dim DimStart As Integer
                 ' "as" and "new" are matched as whole words, so a name such as "base" or "renew"
                 ' keeps its letters.
                 ObjConstructStart = InStr(Line, " new ") + 3
                 ObjConstructLen = InStr(Line, "(") - 1 - (InStr(Line, " new ") + 3)
 
-                ObjNameStart = InStr(Line, " as ")
-                ObjNameLen = InStr(Line, "dim")
-                If ObjNameStart > 0 And ObjNameLen > 0 Then
+                AsStart = InStr(Line, " as ")
+                DimStart = InStr(Line, "dim")
+                If AsStart > 0 And DimStart > 0 Then
                     ' Name is the text between "dim" and "as", and type is the text between "new"
                     ' and "(". "dim ser as new sci(9600)" gives SER and SCI.
                     ObjName = Trim(Line.Substring(InStr(Line, "dim") + 2, InStr(Line, " as ") - (InStr(Line, "dim") + 2))).ToUpper
@@ -101,15 +101,13 @@ Public Class ObjParser
     End Sub
 
     Public Sub SetObj(ByVal ObjName As String, ByVal sObjType As String)
-        Dim z As Type = GetType(ObjType)
-        For Each Objtemp As String In [Enum].GetNames(z)
+        For Each Objtemp As String In [Enum].GetNames(GetType(ObjType))
             ' Only type names that exactly match an ObjType name are kept. Each match grows ObjRef
             ' by one, and duplicates are added again.
             If Objtemp = sObjType Then
                 ReDim Preserve ObjRef(ObjCount)
-                Dim i As Integer = ObjCount
-                ObjRef(i).Name = ObjName
-                ObjRef(i).Type = [Enum].Parse(z, Objtemp)
+                ObjRef(ObjCount).Name = ObjName
+                ObjRef(ObjCount).Type = [Enum].Parse(GetType(ObjType), Objtemp)
                 ObjCount += 1
             End If
         Next

@@ -103,8 +103,8 @@ Public Class frmEdit
     Private Sub frmEdit_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 
         If isDirty Then
-            Dim x As Integer = MsgBox("Current file has changed. Do you wish to save changes?", MsgBoxStyle.YesNoCancel, "nqBasic")
-            Select Case x
+            Dim AnsSave As Integer = MsgBox("Current file has changed. Do you wish to save changes?", MsgBoxStyle.YesNoCancel, "nqBasic")
+            Select Case AnsSave
                 Case MsgBoxResult.Yes
                     SaveFile()
                     e.Cancel = False

@@ -33,7 +33,7 @@ Partial Public Class frmMain
     ''' Single entry point for toolbar and menu commands. Editor commands act on the active child
     ''' only when it is a frmEdit, and are skipped otherwise.
     ''' </summary>
-    Friend Sub ExecuteAppAction(ByVal x As AppAction)
+    Friend Sub ExecuteAppAction(ByVal action As AppAction)
         Dim currentEdit As frmEdit
         Dim EditWindowExists As Boolean = False
         Dim RegisterForm As frmRegister
@@ -45,10 +45,10 @@ Partial Public Class frmMain
         End If
 
         If EnableLog Then
-            rtbLog.AppendText("AppAction " & System.Enum.GetName(GetType(AppAction), x) & "  EW:" & EditWindowExists & vbCrLf)
+            rtbLog.AppendText("AppAction " & System.Enum.GetName(GetType(AppAction), action) & "  EW:" & EditWindowExists & vbCrLf)
         End If
         ' log and perform the action
-        Select Case x
+        Select Case action
             Case AppAction.Register
                 RegisterForm = New frmRegister(Me)
                 RegisterForm.ShowDialog()
@@ -158,7 +158,7 @@ Partial Public Class frmMain
             Case AppAction.PageSetup
                 If EditWindowExists Then
                     Dim oPageSetupDialog As New PageSetupDialog
-                    oPageSetupDialog.Document = CType(currentEdit.seMain.PrintSettings.PrintDocument, Drawing.Printing.PrintDocument)
+                    oPageSetupDialog.Document = currentEdit.seMain.PrintSettings.PrintDocument
                     oPageSetupDialog.ShowDialog(Me)
                 End If
 
@@ -499,7 +499,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub CurrrentProject_NameChanged(ByVal sender As Object) Handles CurrentProject.NameChanged
+    Private Sub CurrentProject_NameChanged(ByVal sender As Object) Handles CurrentProject.NameChanged
         Me.Text = "nqBasic - " + CurrentProject.Name
     End Sub
 

@@ -101,11 +101,11 @@ Partial Public Class frmMain
     End Sub
 	
     Private Sub mnuFile_Popup(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuFile.Popup
-        Dim xFile As frmEdit = Nothing
+        Dim ED As frmEdit = Nothing
         Dim bIsEdit As Boolean = False
         If Not ActiveMdiChild Is Nothing Then
             If ActiveMdiChild.GetType Is GetType(frmEdit) Then
-                xFile = Form.ActiveForm.ActiveMdiChild
+                ED = Form.ActiveForm.ActiveMdiChild
                 bIsEdit = True
             End If
         End If
@@ -127,7 +127,7 @@ Partial Public Class frmMain
             mnuSaveToHTML.Enabled = True
             ' Save is offered only when the active editor's file has unsaved changes. Save As and
             ' the print entries are always offered in an editor.
-            If xFile.xFile.IsDirty Then
+            If ED.xFile.IsDirty Then
                 mnuSaveFile.Enabled = True
             Else
                 mnuSaveFile.Enabled = False
@@ -153,15 +153,15 @@ Partial Public Class frmMain
             mnuEditComment.Enabled = False
             mnuEditUncomment.Enabled = False
         ElseIf ActiveMdiChild.GetType Is GetType(frmEdit) Then
-            Dim xFile As frmEdit = frmMain.ActiveForm.ActiveMdiChild
+            Dim ED As frmEdit = frmMain.ActiveForm.ActiveMdiChild
             'ugly hack because MDI code reference design time selected file and shows properties on
             'opened non activated file
-            If xFile Is Form.ActiveForm.ActiveMdiChild Then
-                mnuEditRedo.Enabled = xFile.seMain.Document.UndoRedo.CanRedo
-                mnuEditUndo.Enabled = xFile.seMain.Document.UndoRedo.CanUndo
+            If ED Is Form.ActiveForm.ActiveMdiChild Then
+                mnuEditRedo.Enabled = ED.seMain.Document.UndoRedo.CanRedo
+                mnuEditUndo.Enabled = ED.seMain.Document.UndoRedo.CanUndo
                 ' With a non-empty selection, cut, copy, delete, comment and uncomment are
                 ' enabled.
-                If xFile.seMain.Document.Selection.Length > 0 Then
+                If ED.seMain.Document.Selection.Length > 0 Then
                     mnuEditCut.Enabled = True
                     mnuEditCopy.Enabled = True
                     mnuEditDelete.Enabled = True
@@ -591,15 +591,13 @@ Partial Public Class frmMain
     End Sub
 
     Private Function FileAllreadyOpen(ByVal FileName As String) As Boolean
-        Dim xFile As frmEdit
-        Dim f As Form
+        Dim ED As frmEdit
         FileAllreadyOpen = False
         If Not MdiChildren Is Nothing Then
-            For Each f In MdiChildren.OfType(Of frmEdit)()
-                xFile = f
+            For Each ED In MdiChildren.OfType(Of frmEdit)()
                 ' Open editors are matched by file name only, not by path. The loop keeps running
                 ' after a match.
-                If xFile.xFile.Name = FileName Then FileAllreadyOpen = True
+                If ED.xFile.Name = FileName Then FileAllreadyOpen = True
             Next
         End If
     End Function
@@ -662,11 +660,11 @@ Partial Public Class frmMain
 	
 	Private Sub frmMain_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Dim sWork As String
-		Dim io As New ActiproSoftware.SyntaxEditor.SyntaxEditor
+		Dim LangEditor As New ActiproSoftware.SyntaxEditor.SyntaxEditor
 		' A temporary SyntaxEditor is used only to load the language from the embedded resource.
 		' The resulting aLang domain is then handed to every frmEdit.
-		io.LoadLanguageDomainFromBinary(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("dalmeDex.nqBasic.lang"))
-		aLang = io.LanguageDomain
+		LangEditor.LoadLanguageDomainFromBinary(System.Reflection.Assembly.GetExecutingAssembly.GetManifestResourceStream("dalmeDex.nqBasic.lang"))
+		aLang = LangEditor.LanguageDomain
 		For Each sWork In Args
 			Select Case sWork
                 Case "-log"
