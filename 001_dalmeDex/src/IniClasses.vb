@@ -190,7 +190,7 @@ Public Class IniFileHandler
                     If ini1.KeyType = IniKey.KeyTypeEnum.KeyString Then
                         ' String values are quoted so IniParse reads them back as string keys;
                         ' integer values are written bare.
-                        sw.WriteLine(ini1.Key & " = " & Chr(34) & ini1.Value & Chr(34))
+                        sw.WriteLine(ini1.Key & " = " & ControlChars.Quote & ini1.Value & ControlChars.Quote)
                     Else
                         sw.WriteLine(ini1.Key & " = " & ini1.Value)
                     End If
@@ -293,13 +293,13 @@ Public Class IniFileHandler
         ElseIf Line.IndexOf("=") > 0 Then
             ' Any double quote makes this a string key whose value is the text between the first
             ' and last quote, so Name = "A=B" gives key Name and value A=B.
-            If Line.IndexOf(Chr(34)) > -1 Then
+            If Line.IndexOf(ControlChars.Quote) > -1 Then
                 ' this is a string key.
                 Ini = New IniKey
                 Ini.Section = CurrentSection
                 Ini.KeyType = IniKey.KeyTypeEnum.KeyString
                 Ini.Key = Trim(Line.Substring(0, Line.IndexOf("=")))
-                Ini.Value = Trim(Line.Substring(Line.IndexOf(Chr(34)) + 1, Line.LastIndexOf(Chr(34)) - Line.IndexOf(Chr(34)) - 1))
+                Ini.Value = Trim(Line.Substring(Line.IndexOf(ControlChars.Quote) + 1, Line.LastIndexOf(ControlChars.Quote) - Line.IndexOf(ControlChars.Quote) - 1))
                 IniData.Add(Ini)
             Else
                 ' this is an Integer key
